@@ -11,7 +11,7 @@ namespace AxePasModLib {
     /// </summary>
     [System.ComponentModel.DesignTimeVisibleAttribute(true)]
     [System.Windows.Forms.AxHost.ClsidAttribute("{a123a483-e1c8-4f45-a94b-8e88e6ac627d}")]
-    public class AxePas : System.Windows.Forms.AxHost {
+    public class AxePas : ActiveX.AxHost {
         
         /// <summary>
         /// Stays null until AttachInterfaces succeeds. Every public method below checks it first,
@@ -321,7 +321,7 @@ namespace AxePasModLib {
     /// </summary>
     [System.ComponentModel.DesignTimeVisibleAttribute(true)]
     [System.Windows.Forms.AxHost.ClsidAttribute("{ca858a00-72a5-4b04-85e1-8e12b2d8535d}")]
-    public class AxHash : System.Windows.Forms.AxHost {
+    public class AxHash : ActiveX.AxHost {
         
         private ePasModLib.IHash ocx;
         
@@ -374,7 +374,7 @@ namespace AxePasModLib {
     /// </summary>
     [System.Windows.Forms.AxHost.ClsidAttribute("{25720bc4-3033-458c-b304-ffa8d7dad085}")]
     [System.ComponentModel.DesignTimeVisibleAttribute(true)]
-    public class AxePas1 : System.Windows.Forms.AxHost {
+    public class AxePas1 : ActiveX.AxHost {
         
         private ePasModLib.IePas1 ocx;
         
