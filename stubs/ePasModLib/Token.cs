@@ -1,20 +1,73 @@
-// Stand-in for the token itself, a device: one in-memory token per process. Each object of the
-// library keeps its own session on it.
+// Stand-in for the token itself, a device: one in-memory token per process, shared by every
+// object of the library, while each object keeps its own session on it (context, open state,
+// current directory and open file). Both faces, ePas1Class and ePasClass, work through it.
 namespace ePasModLib
 {
+    using System;
+    using System.Collections.Generic;
+    using System.Linq;
     using System.Runtime.InteropServices;
+    using System.Security.Cryptography;
 
     internal class Token
     {
         public const int LibVersion = 0x02000001;
         public const int DriverVersion = 0x02000003;
+        public const int MemorySize = 8192;
+        public const int Capabilities = 0x1; // EPAS_CAPS_MD5HMAC
+        private static readonly byte[] SerialNumber = { 0x10, 0x32, 0x54, 0x76, 0x98, 0xBA, 0xDC, 0xFE };
+
+        private static readonly Entry Root = new Entry { Items = new List<Entry>() };
+        private static string name = Environment.GetEnvironmentVariable("EPAS_FRIENDLY_NAME") ?? "Demo Token";
+        private static WAccessInfo access = new WAccessInfo { ucMaxPinRetries = 15, ucCurPinCounter = 15 };
+        private static byte[] userPin = Bytes("1234"), officerPin = Bytes("12345678");
+        private static bool userVerified, officerVerified;
 
         private bool context;
         private bool open;
+        private Entry current;
+        private Entry file;
 
-        public static void Fail(int code)
+        private class Entry
         {
-            throw new COMException("ePasModLib error " + code, unchecked((int)0x80040000) + code);
+            public WFileInfo Info;
+            public byte[] Data;
+            public List<Entry> Items;
+            public Entry Parent;
+        }
+
+        public static COMException Error(int code)
+        {
+            return new COMException("Token error " + code, unchecked((int)0x80040000) + code);
+        }
+
+        public static byte[] Bytes(object data, int count = int.MaxValue)
+        {
+            byte[] bytes = data as byte[] ?? ((string)data).Select(c => (byte)c).ToArray();
+            return bytes.Take(count).ToArray();
+        }
+
+        public static string Text(byte[] bytes)
+        {
+            return new string(bytes.TakeWhile(b => b != 0).Select(b => (char)b).ToArray());
+        }
+
+        public static string Hex(byte[] bytes)
+        {
+            return BitConverter.ToString(bytes).Replace("-", "");
+        }
+
+        public static byte[] Hmac(byte[] key, byte[] text)
+        {
+            return new HMACMD5(key).ComputeHash(text);
+        }
+
+        public static unsafe byte[] BytesAt(ref byte first, int count)
+        {
+            byte[] bytes = new byte[count];
+            fixed (byte* p = &first)
+                Marshal.Copy((IntPtr)p, bytes, 0, count);
+            return bytes;
         }
 
         public void CreateContext()
@@ -28,9 +81,293 @@ namespace ePasModLib
             context = false;
         }
 
+        public void OpenDevice()
+        {
+            if (!context)
+                throw Error(3); // FT_INVALID_COMMAND
+            if (Environment.GetEnvironmentVariable("EPAS_NO_TOKEN") != null)
+                throw Error(6); // FT_UNIT_NOT_FOUND
+            open = true;
+            current = Root;
+            file = null;
+        }
+
         public void CloseDevice()
         {
             open = false;
+            file = null;
+        }
+
+        private void Opened()
+        {
+            if (!open)
+                throw Error(3); // FT_INVALID_COMMAND
+        }
+
+        private static void Allow(byte level)
+        {
+            if (!(level == 0 || level == 1 && userVerified || level == 2 && officerVerified))
+                throw Error(4); // FT_ACCESS_DENIED
+        }
+
+        private static int Used(Entry dir)
+        {
+            return dir.Items.Sum(e => e.Items == null ? e.Data.Length : Used(e));
+        }
+
+        private Entry Find(Entry dir, int id, bool isDir, int notFound)
+        {
+            Entry found = dir.Items.FirstOrDefault(e => e.Info.lID == id && (e.Items != null) == isDir);
+            if (found == null)
+                throw Error(notFound);
+            return found;
+        }
+
+        private void Add(Entry entry)
+        {
+            Opened();
+            Allow(access.ucCreateAccess);
+            if (current.Items.Any(e => e.Info.lID == entry.Info.lID))
+                throw Error(15); // FT_ALREADY_EXISTS
+            if (entry.Data != null && entry.Data.Length > MemorySize - Used(Root))
+                throw Error(16); // FT_NOT_ENOUGH_MEMORY
+            entry.Parent = current;
+            current.Items.Add(entry);
+        }
+
+        public void CreateDir(WDirInfo info)
+        {
+            Entry dir = new Entry { Items = new List<Entry>() };
+            dir.Info.lID = info.lID;
+            dir.Info.lFlags = info.lFlags;
+            dir.Info.ucFileType = 1; // EPAS_FILETYPE_DIR
+            Add(dir);
+            current = dir;
+        }
+
+        public void ChangeDir(int flags, int id)
+        {
+            Opened();
+            if ((flags & 0xF0) == 0x20) // EPAS_DIR_TO_PARENT
+                current = current.Parent ?? current;
+            else
+                current = Find((flags & 0xF0) == 0x10 ? current : Root, id, true, 9); // FT_DIR_NOT_FOUND
+        }
+
+        public void DeleteDir(int id)
+        {
+            Opened();
+            Allow(access.ucDeleteAccess);
+            current.Items.Remove(Find(current, id, true, 9)); // FT_DIR_NOT_FOUND
+        }
+
+        public int[] GetCurrentDir(int maxLevel)
+        {
+            Opened();
+            List<int> path = new List<int>();
+            for (Entry dir = current; dir != Root; dir = dir.Parent)
+                path.Insert(0, dir.Info.lID);
+            return path.Take(maxLevel).ToArray();
+        }
+
+        public WFileInfo Directory(int index)
+        {
+            Opened();
+            if (index < 0 || index >= current.Items.Count)
+                throw Error(24); // FT_ITEM_NOT_FOUND
+            return current.Items[index].Info;
+        }
+
+        public void CreateFile(WFileInfo info)
+        {
+            Entry created = new Entry { Info = info, Data = new byte[info.lFileSize] };
+            Add(created);
+            file = created;
+        }
+
+        private Entry File(int id)
+        {
+            Opened();
+            return Find(current, id, false, 10); // FT_FILE_NOT_FOUND
+        }
+
+        public WFileInfo OpenFile(int flags, int id)
+        {
+            file = File(id);
+            WFileInfo info = file.Info;
+            info.ucGrantedAccess = (byte)((flags >> 4) & 7);
+            return info;
+        }
+
+        public WFileInfo GetFileInfo(int id)
+        {
+            return File(id).Info;
+        }
+
+        public void CloseFile()
+        {
+            Opened();
+            file = null;
+        }
+
+        public void DeleteFile(int id)
+        {
+            Entry deleted = File(id);
+            Allow(access.ucDeleteAccess);
+            current.Items.Remove(deleted);
+            if (file == deleted)
+                file = null;
+        }
+
+        private Entry OpenedFile()
+        {
+            Opened();
+            if (file == null)
+                throw Error(20); // FT_INVALID_FILE_SELECTED
+            return file;
+        }
+
+        public byte[] Read(int offset, int count)
+        {
+            Entry read = OpenedFile();
+            Allow(read.Info.ucReadAccess);
+            return read.Data.Skip(offset).Take(count).ToArray();
+        }
+
+        public int Write(int offset, byte[] buffer)
+        {
+            Entry written = OpenedFile();
+            Allow(written.Info.ucWriteAccess);
+            int count = Math.Max(0, Math.Min(buffer.Length, written.Data.Length - offset));
+            Array.Copy(buffer, 0, written.Data, offset, count);
+            return count;
+        }
+
+        public object GetProperty(int index)
+        {
+            Opened();
+            switch (index)
+            {
+                case 0: // EPAS_PROP_CAPABILITIES
+                    return Capabilities;
+                case 1: // EPAS_PROP_MEM_SIZE
+                    return MemorySize;
+                case 7: // EPAS_PROP_SERNUM
+                    return SerialNumber;
+                case 11: // EPAS_PROP_FRIENDLY_NAME
+                    if (string.IsNullOrEmpty(name))
+                        throw Error(24); // FT_ITEM_NOT_FOUND
+                    return name;
+                default:
+                    throw Error(17); // FT_INVALID_PARAMETER
+            }
+        }
+
+        public void SetProperty(int index, byte[] data)
+        {
+            Opened();
+            if (index == 11) // EPAS_PROP_FRIENDLY_NAME
+                name = Text(data);
+            else if (index != 8 && index != 9) // EPAS_PROP_LED_ON, EPAS_PROP_LED_OFF
+                throw Error(17); // FT_INVALID_PARAMETER
+        }
+
+        public WAccessInfo GetAccessInfo()
+        {
+            Opened();
+            return access;
+        }
+
+        public void SetAccessInfo(WAccessInfo info)
+        {
+            Opened();
+            access = info;
+        }
+
+        public WVersionInfo GetVersionInfo()
+        {
+            Opened();
+            return new WVersionInfo { lDriverVersion = DriverVersion, ucFwVerMajor = 3, ucFwVerMinor = 1, ucProductCode = 0x20 };
+        }
+
+        public WSysInfo GetSysInfo()
+        {
+            Opened();
+            return new WSysInfo { lFreeSpace = MemorySize - Used(Root), ucFileSysType = 1, ucMaxDirLevels = 8 };
+        }
+
+        private static void Check(bool officer, byte[] code)
+        {
+            if (!code.SequenceEqual(officer ? officerPin : userPin))
+            {
+                if (access.ucCurPinCounter > 0)
+                    access.ucCurPinCounter--;
+                throw Error(access.ucCurPinCounter == 0 ? 14 : 4); // FT_PIN_EXPIRED, FT_ACCESS_DENIED
+            }
+            access.ucCurPinCounter = access.ucMaxPinRetries;
+            if (officer)
+                officerVerified = true;
+            else
+                userVerified = true;
+        }
+
+        public void Verify(int flags, byte[] code)
+        {
+            Opened();
+            Check((flags & 0xF) == 1, code); // EPAS_VERIFY_SO_PIN
+        }
+
+        public void ChangeCode(int flags, byte[] oldCode, byte[] newCode)
+        {
+            Opened();
+            int kind = flags & 0xF; // EPAS_CHANGE_MASK
+            if (kind > 2)
+                throw Error(17); // FT_INVALID_PARAMETER
+            Check(kind != 0, oldCode); // EPAS_UNBLOCK_USER_PIN and EPAS_CHANGE_SO_PIN take the SO PIN
+            if (kind == 2)
+                officerPin = newCode;
+            else
+                userPin = newCode;
+        }
+
+        public void ResetSecurityState()
+        {
+            Opened();
+            userVerified = officerVerified = false;
+        }
+
+        public void Cleanup()
+        {
+            ResetSecurityState();
+            file = null;
+        }
+
+        public byte[] GenRandom(int size)
+        {
+            Opened();
+            byte[] bytes = new byte[size];
+            RandomNumberGenerator.Create().GetBytes(bytes);
+            return bytes;
+        }
+
+        private byte[] Key(int id)
+        {
+            Entry key = File(id);
+            Allow(key.Info.ucCryptAccess);
+            return key.Data;
+        }
+
+        public byte[] MD5HMAC(int keyID1, int keyID2, byte[] text)
+        {
+            return Hmac(Key(keyID1).Concat(Key(keyID2)).ToArray(), text);
+        }
+
+        public byte[] HashToken(int flags, int refData, byte[] buffer)
+        {
+            Opened();
+            if ((flags & 0xFF) != 1) // EPAS_HASH_MD5_HMAC
+                throw Error(3); // FT_INVALID_COMMAND
+            return Hmac(Key(refData), buffer);
         }
     }
 }

@@ -1,7 +1,7 @@
-// Stand-in for the token's COM library: ePas1Class, the face with object and string buffers, over the in-memory token of Token.cs.
+// Stand-in for the token's COM library: ePas1Class, the face with object and string buffers,
+// over the in-memory token of Token.cs.
 namespace ePasModLib
 {
-    using System;
     using System.Runtime.InteropServices;
 
     [Guid("25720bc4-3033-458c-b304-ffa8d7dad085")]
@@ -21,7 +21,7 @@ namespace ePasModLib
 
         public void OpenDevice(int lFlags, object appID)
         {
-            throw new NotImplementedException();
+            token.OpenDevice();
         }
 
         public void CloseDevice()
@@ -31,127 +31,134 @@ namespace ePasModLib
 
         public void CreateFile(int lFlags, ref WFileInfo pFileInfo)
         {
-            throw new NotImplementedException();
+            token.CreateFile(pFileInfo);
         }
 
         public void DeleteFile(int lFlags, int lFileID)
         {
-            throw new NotImplementedException();
+            token.DeleteFile(lFileID);
         }
 
         public void OpenFile(int lFlags, int lFileID, ref WFileInfo pFileInfo)
         {
-            throw new NotImplementedException();
+            pFileInfo = token.OpenFile(lFlags, lFileID);
         }
 
         public void CloseFile()
         {
-            throw new NotImplementedException();
+            token.CloseFile();
         }
 
         public void GetFileInfo(int lFlags, int lID, string name, ref WFileInfo pFileInfo)
         {
-            throw new NotImplementedException();
+            pFileInfo = token.GetFileInfo(lID);
         }
 
         public object Read(int lFlags, int lOffset, int lBytesToRead, out int pBytesRead)
         {
-            throw new NotImplementedException();
+            byte[] data = token.Read(lOffset, lBytesToRead);
+            pBytesRead = data.Length;
+            return data;
         }
 
         public void Write(int lFlags, int lOffset, object buffer, int lBytesToWrite, out int pBytesWritten)
         {
-            throw new NotImplementedException();
+            pBytesWritten = token.Write(lOffset, Token.Bytes(buffer, lBytesToWrite));
         }
 
         public void CreateDir(int lFlags, string name, object gUID, ref WDirInfo pDirInfo)
         {
-            throw new NotImplementedException();
+            token.CreateDir(pDirInfo);
         }
 
         public void DeleteDir(int lFlags, int lDirID, string name)
         {
-            throw new NotImplementedException();
+            token.DeleteDir(lDirID);
         }
 
         public object GetCurrentDir(int lFlags, int lMaxLevel, out int pRetLevel)
         {
-            throw new NotImplementedException();
+            int[] path = token.GetCurrentDir(lMaxLevel);
+            pRetLevel = path.Length;
+            return path;
         }
 
         public void ChangeDir(int lFlags, int lDirID, string name)
         {
-            throw new NotImplementedException();
+            token.ChangeDir(lFlags, lDirID);
         }
 
         public void Directory(int lFlags, int lIndex, ref WFileInfo pFileInfo)
         {
-            throw new NotImplementedException();
+            pFileInfo = token.Directory(lIndex);
         }
 
         public object GenRandom(int lFlags, int lSizeOfBuffer)
         {
-            throw new NotImplementedException();
+            return token.GenRandom(lSizeOfBuffer);
         }
 
         public object HashToken(int lFlags, int lRefData, object buffer, int lBufferSize, out int returnedLength)
         {
-            throw new NotImplementedException();
+            byte[] hash = token.HashToken(lFlags, lRefData, Token.Bytes(buffer, lBufferSize));
+            returnedLength = hash.Length;
+            return hash;
         }
 
         public void MD5HMAC(int lKeyID1, int lKeyID2, string pText, int lTextLen, ref object pDigest)
         {
-            throw new NotImplementedException();
+            pDigest = Token.Hex(token.MD5HMAC(lKeyID1, lKeyID2, Token.Bytes(pText, lTextLen)));
         }
 
         public void Verify(int lFlags, ref byte pData, int lDataLen)
         {
-            throw new NotImplementedException();
+            token.Verify(lFlags, Token.BytesAt(ref pData, lDataLen));
         }
 
         public void ChangeCode(int lFlags, ref byte pOldCode, int lSizeOfOldCode, ref byte pNewCode, int lNewCodeLen)
         {
-            throw new NotImplementedException();
+            token.ChangeCode(lFlags, Token.BytesAt(ref pOldCode, lSizeOfOldCode), Token.BytesAt(ref pNewCode, lNewCodeLen));
         }
 
         public void ResetSecurityState(int lFlags)
         {
-            throw new NotImplementedException();
+            token.ResetSecurityState();
         }
 
         public string GetProperty(int lFlags, string refData, int lPropSize)
         {
-            throw new NotImplementedException();
+            object value = token.GetProperty(lFlags);
+            return value is byte[] bytes ? Token.Hex(bytes) : value.ToString();
         }
 
         public void SetProperty(int lFlags, string refData, object propData, int lPropSize)
         {
-            throw new NotImplementedException();
+            token.SetProperty(lFlags, Token.Bytes(propData, lPropSize));
         }
 
         public void GetAccessInfo(int lFlags, ref WAccessInfo pAccessInfo)
         {
-            throw new NotImplementedException();
+            pAccessInfo = token.GetAccessInfo();
         }
 
         public void SetAccessInfo(int lFlags, ref WAccessInfo pAccessInfo)
         {
-            throw new NotImplementedException();
+            token.SetAccessInfo(pAccessInfo);
         }
 
         public void GetVersionInfo(ref WVersionInfo pVersionInfo)
         {
-            throw new NotImplementedException();
+            pVersionInfo = token.GetVersionInfo();
         }
 
         public void GetSysInfo(ref WSysInfo pSysInfo)
         {
-            throw new NotImplementedException();
+            pSysInfo = token.GetSysInfo();
         }
 
         public void Cleanup(int lFlags)
         {
-            throw new NotImplementedException();
+            token.Cleanup();
         }
 
         public int GetLibVersion()
