@@ -70,6 +70,14 @@ namespace ePasModLib
             return bytes;
         }
 
+        public static unsafe int CopyTo(byte[] data, ref byte first, int count)
+        {
+            count = Math.Min(data.Length, count);
+            fixed (byte* p = &first)
+                Marshal.Copy(data, 0, (IntPtr)p, count);
+            return count;
+        }
+
         public void CreateContext()
         {
             context = true;

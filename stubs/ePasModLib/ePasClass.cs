@@ -1,4 +1,6 @@
-// Stand-in for the token's COM library: ePasClass, the face with byte buffers passed by their first element, over the in-memory token of Token.cs.
+// Stand-in for the token's COM library: ePasClass, the face with byte buffers passed by their
+// first element, over the in-memory token of Token.cs. As many elements are read or written from
+// that element as the length argument says.
 namespace ePasModLib
 {
     using System;
@@ -21,7 +23,7 @@ namespace ePasModLib
 
         public void OpenDevice(int lFlags, ref byte pAppID)
         {
-            throw new NotImplementedException();
+            token.OpenDevice();
         }
 
         public void CloseDevice()
@@ -31,127 +33,136 @@ namespace ePasModLib
 
         public void CreateFile(int lFlags, ref WFileInfo pFileInfo)
         {
-            throw new NotImplementedException();
+            token.CreateFile(pFileInfo);
         }
 
         public void DeleteFile(int lFlags, int lFileID)
         {
-            throw new NotImplementedException();
+            token.DeleteFile(lFileID);
         }
 
         public void OpenFile(int lFlags, int lFileID, ref WFileInfo pFileInfo)
         {
-            throw new NotImplementedException();
+            pFileInfo = token.OpenFile(lFlags, lFileID);
         }
 
         public void CloseFile()
         {
-            throw new NotImplementedException();
+            token.CloseFile();
         }
 
         public void GetFileInfo(int lFlags, int lID, ref byte pName, ref WFileInfo pFileInfo)
         {
-            throw new NotImplementedException();
+            pFileInfo = token.GetFileInfo(lID);
         }
 
         public void Read(int lFlags, int lOffset, out byte pBuffer, int lBytesToRead, out int pBytesRead)
         {
-            throw new NotImplementedException();
+            pBuffer = 0;
+            pBytesRead = Token.CopyTo(token.Read(lOffset, lBytesToRead), ref pBuffer, lBytesToRead);
         }
 
         public void Write(int lFlags, int lOffset, ref byte pBuffer, int lBytesToWrite, out int pBytesWritten)
         {
-            throw new NotImplementedException();
+            pBytesWritten = token.Write(lOffset, Token.BytesAt(ref pBuffer, lBytesToWrite));
         }
 
         public void CreateDir(int lFlags, ref byte pName, ref byte pGUID, ref WDirInfo pDirInfo)
         {
-            throw new NotImplementedException();
+            token.CreateDir(pDirInfo);
         }
 
         public void DeleteDir(int lFlags, int lDirID, ref byte pName)
         {
-            throw new NotImplementedException();
+            token.DeleteDir(lDirID);
         }
 
-        public void GetCurrentDir(int lFlags, out int pPath, int lMaxLevel, out int pRetLevel)
+        public unsafe void GetCurrentDir(int lFlags, out int pPath, int lMaxLevel, out int pRetLevel)
         {
-            throw new NotImplementedException();
+            int[] path = token.GetCurrentDir(lMaxLevel);
+            pPath = 0;
+            fixed (int* p = &pPath)
+                Marshal.Copy(path, 0, (IntPtr)p, path.Length);
+            pRetLevel = path.Length;
         }
 
         public void ChangeDir(int lFlags, int lDirID, ref byte pName)
         {
-            throw new NotImplementedException();
+            token.ChangeDir(lFlags, lDirID);
         }
 
         public void Directory(int lFlags, int lIndex, ref WFileInfo pFileInfo)
         {
-            throw new NotImplementedException();
+            pFileInfo = token.Directory(lIndex);
         }
 
         public void GenRandom(int lFlags, ref byte pBuffer, int lSizeOfBuffer)
         {
-            throw new NotImplementedException();
+            Token.CopyTo(token.GenRandom(lSizeOfBuffer), ref pBuffer, lSizeOfBuffer);
         }
 
         public void HashToken(int lFlags, int lRefData, ref byte pBuffer, int lBufferSize, out byte pResponse, int lRespSize, out int returnedLength)
         {
-            throw new NotImplementedException();
+            byte[] hash = token.HashToken(lFlags, lRefData, Token.BytesAt(ref pBuffer, lBufferSize));
+            pResponse = 0;
+            returnedLength = Token.CopyTo(hash, ref pResponse, lRespSize);
         }
 
         public void MD5HMAC(int lKeyID1, int lKeyID2, ref byte pText, int lTextLen, out byte pDigest)
         {
-            throw new NotImplementedException();
+            pDigest = 0;
+            Token.CopyTo(token.MD5HMAC(lKeyID1, lKeyID2, Token.BytesAt(ref pText, lTextLen)), ref pDigest, 16);
         }
 
         public void Verify(int lFlags, ref byte pData, int lDataLen)
         {
-            throw new NotImplementedException();
+            token.Verify(lFlags, Token.BytesAt(ref pData, lDataLen));
         }
 
         public void ChangeCode(int lFlags, ref byte pOldCode, int lSizeOfOldCode, ref byte pNewCode, int lNewCodeLen)
         {
-            throw new NotImplementedException();
+            token.ChangeCode(lFlags, Token.BytesAt(ref pOldCode, lSizeOfOldCode), Token.BytesAt(ref pNewCode, lNewCodeLen));
         }
 
         public void ResetSecurityState(int lFlags)
         {
-            throw new NotImplementedException();
+            token.ResetSecurityState();
         }
 
         public void GetProperty(int lFlags, ref byte pRefData, ref byte pPropData, int lPropSize)
         {
-            throw new NotImplementedException();
+            object value = token.GetProperty(lFlags);
+            Token.CopyTo(value is int number ? BitConverter.GetBytes(number) : Token.Bytes(value), ref pPropData, lPropSize);
         }
 
         public void SetProperty(int lFlags, ref byte pRefData, ref byte pPropData, int lPropSize)
         {
-            throw new NotImplementedException();
+            token.SetProperty(lFlags, Token.BytesAt(ref pPropData, lPropSize));
         }
 
         public void GetAccessInfo(int lFlags, ref WAccessInfo pAccessInfo)
         {
-            throw new NotImplementedException();
+            pAccessInfo = token.GetAccessInfo();
         }
 
         public void SetAccessInfo(int lFlags, ref WAccessInfo pAccessInfo)
         {
-            throw new NotImplementedException();
+            token.SetAccessInfo(pAccessInfo);
         }
 
         public void GetVersionInfo(ref WVersionInfo pVersionInfo)
         {
-            throw new NotImplementedException();
+            pVersionInfo = token.GetVersionInfo();
         }
 
         public void GetSysInfo(ref WSysInfo pSysInfo)
         {
-            throw new NotImplementedException();
+            pSysInfo = token.GetSysInfo();
         }
 
         public void Cleanup(int lFlags)
         {
-            throw new NotImplementedException();
+            token.Cleanup();
         }
 
         public int GetLibVersion()
