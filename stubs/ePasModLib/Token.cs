@@ -1,6 +1,7 @@
 // Stand-in for the token itself, a device: one in-memory token per process, shared by every
 // object of the library, while each object keeps its own session on it (context, open state,
-// current directory and open file). Both faces, ePas1Class and ePasClass, work through it.
+// current directory and open file). It is the base of both faces, ePas1Class and ePasClass,
+// and holds the members that they share; the faces only convert their buffers.
 namespace ePasModLib
 {
     using System;
@@ -9,12 +10,12 @@ namespace ePasModLib
     using System.Runtime.InteropServices;
     using System.Security.Cryptography;
 
-    internal class Token
+    public abstract class Token
     {
-        public const int LibVersion = 0x02000001;
-        public const int DriverVersion = 0x02000003;
-        public const int MemorySize = 8192;
-        public const int Capabilities = 0x1; // EPAS_CAPS_MD5HMAC
+        private const int LibVersion = 0x02000001;
+        private const int DriverVersion = 0x02000003;
+        private const int MemorySize = 8192;
+        private const int Capabilities = 0x1; // EPAS_CAPS_MD5HMAC
         private static readonly byte[] SerialNumber = { 0x10, 0x32, 0x54, 0x76, 0x98, 0xBA, 0xDC, 0xFE };
 
         private static readonly Entry Root = new Entry { Items = new List<Entry>() };
@@ -36,33 +37,33 @@ namespace ePasModLib
             public Entry Parent;
         }
 
-        public static COMException Error(int code)
+        internal static COMException Error(int code)
         {
             return new COMException("Token error " + code, unchecked((int)0x80040000) + code);
         }
 
-        public static byte[] Bytes(object data, int count = int.MaxValue)
+        internal static byte[] Bytes(object data, int count = int.MaxValue)
         {
             byte[] bytes = data as byte[] ?? ((string)data).Select(c => (byte)c).ToArray();
             return bytes.Take(count).ToArray();
         }
 
-        public static string Text(byte[] bytes)
+        internal static string Text(byte[] bytes)
         {
             return new string(bytes.TakeWhile(b => b != 0).Select(b => (char)b).ToArray());
         }
 
-        public static string Hex(byte[] bytes)
+        internal static string Hex(byte[] bytes)
         {
             return BitConverter.ToString(bytes).Replace("-", "");
         }
 
-        public static byte[] Hmac(byte[] key, byte[] text)
+        internal static byte[] Hmac(byte[] key, byte[] text)
         {
             return new HMACMD5(key).ComputeHash(text);
         }
 
-        public static unsafe byte[] BytesAt(ref byte first, int count)
+        internal static unsafe byte[] BytesAt(ref byte first, int count)
         {
             byte[] bytes = new byte[count];
             fixed (byte* p = &first)
@@ -70,7 +71,7 @@ namespace ePasModLib
             return bytes;
         }
 
-        public static unsafe int CopyTo(byte[] data, ref byte first, int count)
+        internal static unsafe int CopyTo(byte[] data, ref byte first, int count)
         {
             count = Math.Min(data.Length, count);
             fixed (byte* p = &first)
@@ -78,7 +79,7 @@ namespace ePasModLib
             return count;
         }
 
-        public void CreateContext()
+        public void CreateContext(int lFlags, int lApiVersion)
         {
             context = true;
         }
@@ -89,7 +90,7 @@ namespace ePasModLib
             context = false;
         }
 
-        public void OpenDevice()
+        internal void OpenDevice()
         {
             if (!context)
                 throw Error(3); // FT_INVALID_COMMAND
@@ -143,7 +144,7 @@ namespace ePasModLib
             current.Items.Add(entry);
         }
 
-        public void CreateDir(WDirInfo info)
+        internal void CreateDir(WDirInfo info)
         {
             Entry dir = new Entry { Items = new List<Entry>() };
             dir.Info.lID = info.lID;
@@ -153,7 +154,7 @@ namespace ePasModLib
             current = dir;
         }
 
-        public void ChangeDir(int flags, int id)
+        internal void ChangeDir(int flags, int id)
         {
             Opened();
             if ((flags & 0xF0) == 0x20) // EPAS_DIR_TO_PARENT
@@ -162,14 +163,14 @@ namespace ePasModLib
                 current = Find((flags & 0xF0) == 0x10 ? current : Root, id, true, 9); // FT_DIR_NOT_FOUND
         }
 
-        public void DeleteDir(int id)
+        internal void DeleteDir(int id)
         {
             Opened();
             Allow(access.ucDeleteAccess);
             current.Items.Remove(Find(current, id, true, 9)); // FT_DIR_NOT_FOUND
         }
 
-        public int[] GetCurrentDir(int maxLevel)
+        internal int[] GetCurrentDir(int maxLevel)
         {
             Opened();
             List<int> path = new List<int>();
@@ -178,17 +179,17 @@ namespace ePasModLib
             return path.Take(maxLevel).ToArray();
         }
 
-        public WFileInfo Directory(int index)
+        public void Directory(int lFlags, int lIndex, ref WFileInfo pFileInfo)
         {
             Opened();
-            if (index < 0 || index >= current.Items.Count)
+            if (lIndex < 0 || lIndex >= current.Items.Count)
                 throw Error(24); // FT_ITEM_NOT_FOUND
-            return current.Items[index].Info;
+            pFileInfo = current.Items[lIndex].Info;
         }
 
-        public void CreateFile(WFileInfo info)
+        public void CreateFile(int lFlags, ref WFileInfo pFileInfo)
         {
-            Entry created = new Entry { Info = info, Data = new byte[info.lFileSize] };
+            Entry created = new Entry { Info = pFileInfo, Data = new byte[pFileInfo.lFileSize] };
             Add(created);
             file = created;
         }
@@ -199,15 +200,14 @@ namespace ePasModLib
             return Find(current, id, false, 10); // FT_FILE_NOT_FOUND
         }
 
-        public WFileInfo OpenFile(int flags, int id)
+        public void OpenFile(int lFlags, int lFileID, ref WFileInfo pFileInfo)
         {
-            file = File(id);
-            WFileInfo info = file.Info;
-            info.ucGrantedAccess = (byte)((flags >> 4) & 7);
-            return info;
+            file = File(lFileID);
+            pFileInfo = file.Info;
+            pFileInfo.ucGrantedAccess = (byte)((lFlags >> 4) & 7);
         }
 
-        public WFileInfo GetFileInfo(int id)
+        internal WFileInfo GetFileInfo(int id)
         {
             return File(id).Info;
         }
@@ -218,9 +218,9 @@ namespace ePasModLib
             file = null;
         }
 
-        public void DeleteFile(int id)
+        public void DeleteFile(int lFlags, int lFileID)
         {
-            Entry deleted = File(id);
+            Entry deleted = File(lFileID);
             Allow(access.ucDeleteAccess);
             current.Items.Remove(deleted);
             if (file == deleted)
@@ -235,14 +235,14 @@ namespace ePasModLib
             return file;
         }
 
-        public byte[] Read(int offset, int count)
+        internal byte[] Read(int offset, int count)
         {
             Entry read = OpenedFile();
             Allow(read.Info.ucReadAccess);
             return read.Data.Skip(offset).Take(count).ToArray();
         }
 
-        public int Write(int offset, byte[] buffer)
+        internal int Write(int offset, byte[] buffer)
         {
             Entry written = OpenedFile();
             Allow(written.Info.ucWriteAccess);
@@ -251,7 +251,7 @@ namespace ePasModLib
             return count;
         }
 
-        public object GetProperty(int index)
+        internal object GetProperty(int index)
         {
             Opened();
             switch (index)
@@ -271,7 +271,7 @@ namespace ePasModLib
             }
         }
 
-        public void SetProperty(int index, byte[] data)
+        internal void SetProperty(int index, byte[] data)
         {
             Opened();
             if (index == 11) // EPAS_PROP_FRIENDLY_NAME
@@ -280,28 +280,28 @@ namespace ePasModLib
                 throw Error(17); // FT_INVALID_PARAMETER
         }
 
-        public WAccessInfo GetAccessInfo()
+        public void GetAccessInfo(int lFlags, ref WAccessInfo pAccessInfo)
         {
             Opened();
-            return access;
+            pAccessInfo = access;
         }
 
-        public void SetAccessInfo(WAccessInfo info)
+        public void SetAccessInfo(int lFlags, ref WAccessInfo pAccessInfo)
         {
             Opened();
-            access = info;
+            access = pAccessInfo;
         }
 
-        public WVersionInfo GetVersionInfo()
+        public void GetVersionInfo(ref WVersionInfo pVersionInfo)
         {
             Opened();
-            return new WVersionInfo { lDriverVersion = DriverVersion, ucFwVerMajor = 3, ucFwVerMinor = 1, ucProductCode = 0x20 };
+            pVersionInfo = new WVersionInfo { lDriverVersion = DriverVersion, ucFwVerMajor = 3, ucFwVerMinor = 1, ucProductCode = 0x20 };
         }
 
-        public WSysInfo GetSysInfo()
+        public void GetSysInfo(ref WSysInfo pSysInfo)
         {
             Opened();
-            return new WSysInfo { lFreeSpace = MemorySize - Used(Root), ucFileSysType = 1, ucMaxDirLevels = 8 };
+            pSysInfo = new WSysInfo { lFreeSpace = MemorySize - Used(Root), ucFileSysType = 1, ucMaxDirLevels = 8 };
         }
 
         private static void Check(bool officer, byte[] code)
@@ -319,38 +319,38 @@ namespace ePasModLib
                 userVerified = true;
         }
 
-        public void Verify(int flags, byte[] code)
+        public void Verify(int lFlags, ref byte pData, int lDataLen)
         {
             Opened();
-            Check((flags & 0xF) == 1, code); // EPAS_VERIFY_SO_PIN
+            Check((lFlags & 0xF) == 1, BytesAt(ref pData, lDataLen)); // EPAS_VERIFY_SO_PIN
         }
 
-        public void ChangeCode(int flags, byte[] oldCode, byte[] newCode)
+        public void ChangeCode(int lFlags, ref byte pOldCode, int lSizeOfOldCode, ref byte pNewCode, int lNewCodeLen)
         {
             Opened();
-            int kind = flags & 0xF; // EPAS_CHANGE_MASK
+            int kind = lFlags & 0xF; // EPAS_CHANGE_MASK
             if (kind > 2)
                 throw Error(17); // FT_INVALID_PARAMETER
-            Check(kind != 0, oldCode); // EPAS_UNBLOCK_USER_PIN and EPAS_CHANGE_SO_PIN take the SO PIN
+            Check(kind != 0, BytesAt(ref pOldCode, lSizeOfOldCode)); // EPAS_UNBLOCK_USER_PIN and EPAS_CHANGE_SO_PIN take the SO PIN
             if (kind == 2)
-                officerPin = newCode;
+                officerPin = BytesAt(ref pNewCode, lNewCodeLen);
             else
-                userPin = newCode;
+                userPin = BytesAt(ref pNewCode, lNewCodeLen);
         }
 
-        public void ResetSecurityState()
+        public void ResetSecurityState(int lFlags)
         {
             Opened();
             userVerified = officerVerified = false;
         }
 
-        public void Cleanup()
+        public void Cleanup(int lFlags)
         {
-            ResetSecurityState();
+            ResetSecurityState(lFlags);
             file = null;
         }
 
-        public byte[] GenRandom(int size)
+        internal byte[] GenRandom(int size)
         {
             Opened();
             byte[] bytes = new byte[size];
@@ -365,17 +365,27 @@ namespace ePasModLib
             return key.Data;
         }
 
-        public byte[] MD5HMAC(int keyID1, int keyID2, byte[] text)
+        internal byte[] MD5HMAC(int keyID1, int keyID2, byte[] text)
         {
             return Hmac(Key(keyID1).Concat(Key(keyID2)).ToArray(), text);
         }
 
-        public byte[] HashToken(int flags, int refData, byte[] buffer)
+        internal byte[] HashToken(int flags, int refData, byte[] buffer)
         {
             Opened();
             if ((flags & 0xFF) != 1) // EPAS_HASH_MD5_HMAC
                 throw Error(3); // FT_INVALID_COMMAND
             return Hmac(Key(refData), buffer);
+        }
+
+        public int GetLibVersion()
+        {
+            return LibVersion;
+        }
+
+        public int GetDriverVersion()
+        {
+            return DriverVersion;
         }
     }
 }
