@@ -24,6 +24,7 @@ Partial Friend Class frmMain
 	' Create a directory to select for demonstration
 	'**********************************************
 	Private Function CreateDemoDir(ByVal DirID As Integer)
+		On Error Resume Next
 		'*** Store the ID of the demo directory ***
 		epsDirInfo.lID = DirID
 		' epsDirInfo.lID must be set before this call; the application name and the GUID bytes
@@ -35,6 +36,7 @@ Partial Friend Class frmMain
 	' Remove the demonstration directory
 	'************************************************
 	Private Function RemoveDemoDir(ByVal DirID As Integer)
+		On Error Resume Next
 		'*** Change to root directory first (otherwise the following
 		'*** delete operation will fail, since the demo-dir is the
 		'*** current directory)
@@ -616,6 +618,7 @@ Partial Friend Class frmMain
     ' Initialize the form
     '********************************************
     Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        On Error Resume Next
         Dim i As Integer
         Dim strTmp As String
         Dim lTmp As Integer
@@ -672,6 +675,7 @@ Partial Friend Class frmMain
     '*** Terminate Program
     '************************************
     Private Sub frmMain_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        On Error Resume Next
         ' Close the device
         ePass.CloseDevice()
         ' Delete all the context

@@ -385,6 +385,8 @@ namespace ePasModLib
 
         public int GetDriverVersion()
         {
+            if (Environment.GetEnvironmentVariable("EPAS_NO_DRIVER") != null)
+                throw Error(1); // FT_CANNOT_OPEN_DRIVER
             return DriverVersion;
         }
     }

@@ -22,6 +22,20 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub WindowOpensAndCreatesTheContextWhenTheDriverFails()
+        Environment.SetEnvironmentVariable("EPAS_NO_DRIVER", "1")
+        Try
+            Using form As frmMain = Shown()
+                Assert.Contains("* Get ePass driver version failed." & vbCrLf & "  => Can't open the driver.", form.txtInfo.Text)
+                Assert.Contains("* Create ePass device context handle successful.", form.txtInfo.Text)
+                form.Close()
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("EPAS_NO_DRIVER", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DeviceOperationListsTheTokenAndEnablesTheDemos()
         Using form As frmMain = Shown()
             form.btnDeviceDemo.PerformClick()
