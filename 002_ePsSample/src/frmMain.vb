@@ -406,7 +406,9 @@ Partial Friend Class frmMain
 		ShowInfo(System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Magenta), "===================================================")
 
 
-		CreateDemoDir(&H200)
+		If False = CreateDemoDir(&H200) Then
+			Exit Sub
+		End If
 		' select the directory
 		CheckOP("CreateDemoDir")
 		'** Compute HMAC by software **
@@ -414,6 +416,7 @@ Partial Friend Class frmMain
 		'*** Store the first and second key file ***
 
 		If False = CheckOP("Hash MD5_HMAC by software") Then
+			RemoveDemoDir(&H200)
 			Exit Sub
 		End If
 		' The HMAC call above hashed empty data only to obtain the two key-file strings derived
@@ -441,12 +444,14 @@ Partial Friend Class frmMain
 		' Write takes no file ID and goes into the file CreateFile just made, so each key must be
 		' written right after its own file is created.
 		If False = CheckOP("Create first key file") Then
+			RemoveDemoDir(&H200)
 			Exit Sub
 		End If
 
 		'*** Save the first key ***
 		ePass.Write(&H0, &H0, CObj(FirstKeyFile), 16, dwWriteReadLen)
 		If False = CheckOP("Save to first key file") Then
+			RemoveDemoDir(&H200)
 			Exit Sub
 		End If
 
@@ -460,12 +465,14 @@ Partial Friend Class frmMain
 		epsFileInfo.ucCryptAccess = &H0
 		ePass.CreateFile(&H0, epsFileInfo)
 		If False = CheckOP("Create second key file") Then
+			RemoveDemoDir(&H200)
 			Exit Sub
 		End If
 
 		'*** Save the second key ***
 		ePass.Write(&H0, &H0, CObj(SecondKeyFile), 16, dwWriteReadLen)
 		If False = CheckOP("Save to second key file") Then
+			RemoveDemoDir(&H200)
 			Exit Sub
 		End If
 
@@ -493,6 +500,7 @@ Partial Friend Class frmMain
         ' &H1234 and &H2345. The parentheses pass a copy, so the control cannot alter strTestData.
         ePass.MD5HMAC(&H1234, &H2345, (strTestData), Len(strTestData), sHashEPass) ' get the HMAC
         If False = CheckOP("MD5_HMAC compute by ePass") Then
+            RemoveDemoDir(&H200)
             Exit Sub
         End If
 
@@ -560,7 +568,9 @@ Partial Friend Class frmMain
         ShowInfo(System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Magenta), "Domonstraction for directory and file operation function")
         ShowInfo(System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Magenta), "========================================================")
 
-        CreateDemoDir(&H400)
+        If False = CreateDemoDir(&H400) Then
+            Exit Sub
+        End If
 
         epsFileInfo.lID = &H32F5
         epsFileInfo.lFileSize = 32
@@ -572,6 +582,7 @@ Partial Friend Class frmMain
 
         ePass.CreateFile(&H0, epsFileInfo)
         If False = CheckOP("Create a file for demo") Then
+            RemoveDemoDir(&H400)
             Exit Sub
         End If
         ' Write data to the file
@@ -580,6 +591,7 @@ Partial Friend Class frmMain
         ' Only the 22 characters of the text are written, though bDemoData holds 32 bytes.
         ePass.Write(0, 0, CObj(bDemoData), Len(strDemoData), dwWriteReadLen)
         If False = CheckOP("Write something to the demo-file") Then
+            RemoveDemoDir(&H400)
             Exit Sub
         End If
         Call ShowResult(CStr(dwWriteReadLen) & " bytes written.")
@@ -587,16 +599,19 @@ Partial Friend Class frmMain
         'Close the file (to force sync to flash)
         ePass.CloseFile()
         If False = CheckOP("Close the demo-file") Then
+            RemoveDemoDir(&H400)
             Exit Sub
         End If
         'Re-open the file
         ePass.OpenFile(&H0, &H32F5, epsFileInfo)
         If False = CheckOP("Re-open the demo-file") Then
+            RemoveDemoDir(&H400)
             Exit Sub
         End If
         ' Read data from file
         bDemoData = CType(ePass.Read(0, 0, CInt(epsFileInfo.lFileSize), dwReadBytes), Byte())
         If False = CheckOP("Read from the demo-file") Then
+            RemoveDemoDir(&H400)
             Exit Sub
         End If
         Call ShowResult(CStr(dwReadBytes) & " bytes read.")
@@ -606,6 +621,7 @@ Partial Friend Class frmMain
         ' Remove the file
         ePass.DeleteFile(&H0, &H32F5)
         If False = CheckOP("Remove the demo-file") Then
+            RemoveDemoDir(&H400)
             Exit Sub
         End If
 

@@ -94,6 +94,24 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub FileDirOperationStopsWhenTheDemoDirectoryExists()
+        Dim dirInfo As ePasModLib.WDirInfo
+        dirInfo.lID = &H400
+        Using form As frmMain = Shown()
+            form.btnDeviceDemo.PerformClick()
+            form.ePass.CreateDir(0, "", New Byte(15) {}, dirInfo)
+            form.ePass.ChangeDir(32, 0, "")
+            Try
+                form.btnFileDemo.PerformClick()
+                Assert.EndsWith("* Create a directory for demo failed." & vbCrLf & "  => Directory or file already exist." & vbCrLf, form.txtInfo.Text)
+            Finally
+                form.ePass.DeleteDir(0, &H400, "")
+            End Try
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CryptoOperationVerifiesTheTokenDigest()
         Using form As frmMain = Shown()
             form.btnDeviceDemo.PerformClick()
