@@ -252,11 +252,11 @@ Public Const FT_INVALID_STATUS As Short = &HFF
 '//  Output  : ByteArray   Byte array containing converted string.
 '//
 '/-------------------------------------------------------------------
-Public Sub StringToByteArray(ByRef ByteArray() As Byte, ByRef str_Renamed As String, ByRef lSize As Integer)
+Public Sub StringToByteArray(ByRef ByteArray() As Byte, ByRef Str_ As String, ByRef lSize As Integer)
     Dim l As Integer
     Dim temp_string As String
 
-    temp_string = str_Renamed
+    temp_string = Str_
     ' Copies one character per byte, then pads with zero bytes once the string runs out.
     ' Characters past lSize are dropped. ByteArray must hold at least lSize elements: "AB" with
     ' lSize 4 gives {65, 66, 0, 0}.
@@ -281,15 +281,15 @@ End Sub
 '//  Output  : Str_        String created from byte array.
 '//
 '/-------------------------------------------------------------------
-Public Sub ByteArrayToString(ByRef str_Renamed As String, ByRef ByteArray() As Byte, ByRef lSize As Integer)
+Public Sub ByteArrayToString(ByRef Str_ As String, ByRef ByteArray() As Byte, ByRef lSize As Integer)
     Dim l As Integer
 
     ' Clears the output first, unlike HexToString, which appends.
-    str_Renamed = ""
+    Str_ = ""
     For l = EPAS_NULL To lSize - 1
         ' Zero bytes are skipped rather than ending the string, so {&H41, 0, &H42} gives "AB".
         If ByteArray(l) Then
-            str_Renamed = str_Renamed & Chr(ByteArray(l))
+            Str_ = Str_ & Chr(ByteArray(l))
         End If
     Next l
 End Sub
@@ -305,8 +305,8 @@ End Sub
 '//  Output  : Str_        String created from binary array.
 '//
 '/-------------------------------------------------------------------
-Public Sub HexToString(ByRef ByteArray() As Byte, ByRef str_Renamed As String, ByRef lSize As Integer)
-    ' Output is appended to whatever str_Renamed already holds. Pass an empty string to get only
+Public Sub HexToString(ByRef ByteArray() As Byte, ByRef Str_ As String, ByRef lSize As Integer)
+    ' Output is appended to whatever Str_ already holds. Pass an empty string to get only
     ' the hex digits.
     Dim l As Integer
     Dim j As Byte
@@ -317,16 +317,16 @@ Public Sub HexToString(ByRef ByteArray() As Byte, ByRef str_Renamed As String, B
         'for each nibble
         j = ByteArray(l) \ &H10
         If j > 9 Then
-            str_Renamed = str_Renamed & Chr(j + Asc("A") - 10)
+            Str_ = Str_ & Chr(j + Asc("A") - 10)
         Else
-            str_Renamed = str_Renamed & Chr(j + Asc("0"))
+            Str_ = Str_ & Chr(j + Asc("0"))
         End If
 
         j = ByteArray(l) Mod &H10
         If j > 9 Then
-            str_Renamed = str_Renamed & Chr(j + Asc("A") - 10)
+            Str_ = Str_ & Chr(j + Asc("A") - 10)
         Else
-            str_Renamed = str_Renamed & Chr(j + Asc("0"))
+            Str_ = Str_ & Chr(j + Asc("0"))
         End If
     Next l
 End Sub
@@ -342,7 +342,7 @@ End Sub
 '//  Output  : ByteArray   Byte array containing binary value.
 '//
 '/-------------------------------------------------------------------
-Public Sub StringToHex(ByRef ByteArray() As Byte, ByRef str_Renamed As String, ByRef lSize As Integer)
+Public Sub StringToHex(ByRef ByteArray() As Byte, ByRef Str_ As String, ByRef lSize As Integer)
     Dim l As Integer
     Dim j As Byte
     Dim temp_string As String
@@ -353,10 +353,10 @@ Public Sub StringToHex(ByRef ByteArray() As Byte, ByRef str_Renamed As String, B
     Next l
 
     ' The prefix check runs before UCase, so only an upper case "&H" is stripped.
-    If Left(str_Renamed, 2) = "&H" Then
-        temp_string = UCase(Right(str_Renamed, Len(str_Renamed) - 2))
+    If Left(Str_, 2) = "&H" Then
+        temp_string = UCase(Right(Str_, Len(Str_) - 2))
     Else
-        temp_string = UCase(str_Renamed)
+        temp_string = UCase(Str_)
     End If
 
     ' Digits are read left to right, so the first two go into ByteArray(0): "1234" with lSize 2
@@ -450,7 +450,7 @@ Public Sub LongToByteArray(ByRef ByteArray() As Byte, ByRef l As Integer)
 
     ' add data
     Dim TempStr As String
-    Dim Str_Renamed As String
+    Dim HexPart As String
 
     ' Hex writes no leading zeros, and a negative value comes out in its 8 digit two's complement
     ' form (-1 gives "FFFFFFFF"). Bytes past the last digit are not written below, so the clearing
@@ -460,25 +460,25 @@ Public Sub LongToByteArray(ByRef ByteArray() As Byte, ByRef l As Integer)
     ' Digits are taken two at a time from the right, so ByteArray(0) gets the least significant
     ' byte: &H1234 gives {&H34, &H12, 0, 0}. With an odd digit count the last byte gets a single
     ' digit: &H123 gives {&H23, &H01, 0, 0}.
-    Str_Renamed = Right(TempStr, 2)
-    ByteArray(0) = Val("&H" + Str_Renamed)
+    HexPart = Right(TempStr, 2)
+    ByteArray(0) = Val("&H" + HexPart)
 
     If Len(TempStr) > 2 Then
         TempStr = Left(TempStr, Len(TempStr) - 2)
-        Str_Renamed = Right(TempStr, 2)
-        ByteArray(1) = Val("&H" + Str_Renamed)
+        HexPart = Right(TempStr, 2)
+        ByteArray(1) = Val("&H" + HexPart)
     End If
 
     If Len(TempStr) > 2 Then
         TempStr = Left(TempStr, Len(TempStr) - 2)
-        Str_Renamed = Right(TempStr, 2)
-        ByteArray(2) = Val("&H" + Str_Renamed)
+        HexPart = Right(TempStr, 2)
+        ByteArray(2) = Val("&H" + HexPart)
     End If
 
     If Len(TempStr) > 2 Then
         TempStr = Left(TempStr, Len(TempStr) - 2)
-        Str_Renamed = Right(TempStr, 2)
-        ByteArray(3) = Val("&H" + Str_Renamed)
+        HexPart = Right(TempStr, 2)
+        ByteArray(3) = Val("&H" + HexPart)
     End If
 
 
@@ -504,26 +504,26 @@ Public Sub VersionToString(ByRef Version As Integer, ByRef Info As String)
 
     ' add data
     Dim TempStr As String
-    Dim Str_Renamed As String
+    Dim HexPart As String
 
     ' Hex(Version) is cut from the right: the low four digits give Build, and the next digits give
     ' Minor and then Major. Each part is printed in decimal. &H01020003 has Hex "1020003", so Info
     ' is "1.2.3".
     TempStr = Hex(Version)
 
-    Str_Renamed = Right(TempStr, 4)
-    Build = Val("&H" + Str_Renamed)
+    HexPart = Right(TempStr, 4)
+    Build = Val("&H" + HexPart)
 
     If Len(TempStr) > 4 Then
         TempStr = Left(TempStr, Len(TempStr) - 4)
-        Str_Renamed = Right(TempStr, 2)
-        Minor = Val("&H" + Str_Renamed)
+        HexPart = Right(TempStr, 2)
+        Minor = Val("&H" + HexPart)
     End If
 
     If Len(TempStr) > 2 Then
         TempStr = Left(TempStr, Len(TempStr) - 2)
-        Str_Renamed = Right(TempStr, 2)
-        Major = Val("&H" + Str_Renamed)
+        HexPart = Right(TempStr, 2)
+        Major = Val("&H" + HexPart)
     End If
 
     Info = Major & "." & Minor & "." & Build
