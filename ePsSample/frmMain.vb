@@ -40,9 +40,9 @@ Partial Friend Class frmMain
 		'*** Change to root directory first (otherwise the following
 		'*** delete operation will fail, since the demo-dir is the
 		'*** current directory)
-		ePass.ChangeDir(32, &H0, "")
+		ePass.ChangeDir(EPAS_DIR_TO_PARENT, EPAS_ROOT_DIR, "")
 		' The ID must match the one passed to CreateDemoDir.
-		ePass.DeleteDir(512, DirID, "")
+		ePass.DeleteDir(EPAS_DIR_BY_LONG_ID, DirID, "")
 		CheckOP("Remove the demo-directory")
 	End Function
 	'**********************************************************
@@ -160,55 +160,55 @@ Partial Friend Class frmMain
         ' Codes come from ConvertErrorCode, so any value from 0 to 255 can arrive here. 18 and any
         ' other unlisted value give the unknown-error text.
         ErrCode = ConvertErrorCode()
-        If ErrCode = 1 Then
+        If ErrCode = FT_CANNOT_OPEN_DRIVER Then
             Info = "Can't open the driver."
-        ElseIf ErrCode = 2 Then
+        ElseIf ErrCode = FT_INVALID_DRVR_VERSION Then
             Info = "Driver version not supported."
-        ElseIf ErrCode = 3 Then
+        ElseIf ErrCode = FT_INVALID_COMMAND Then
             Info = "Invalid command sent to API."
-        ElseIf ErrCode = 4 Then
+        ElseIf ErrCode = FT_ACCESS_DENIED Then
             Info = "Access denied."
-        ElseIf ErrCode = 5 Then
+        ElseIf ErrCode = FT_ALREADY_ZERO Then
             Info = "Counter already zero."
-        ElseIf ErrCode = 6 Then
+        ElseIf ErrCode = FT_UNIT_NOT_FOUND Then
             Info = "Device not found."
-        ElseIf ErrCode = 7 Then
+        ElseIf ErrCode = FT_DEVICE_REMOVED Then
             Info = "Device removed."
-        ElseIf ErrCode = 8 Then
+        ElseIf ErrCode = FT_COMMUNICATIONS_ERROR Then
             Info = "Device communication error."
-        ElseIf ErrCode = 9 Then
+        ElseIf ErrCode = FT_DIR_NOT_FOUND Then
             Info = "Directory does not exist."
-        ElseIf ErrCode = 10 Then
+        ElseIf ErrCode = FT_FILE_NOT_FOUND Then
             Info = "File not found."
-        ElseIf ErrCode = 11 Then
+        ElseIf ErrCode = FT_MEM_CORRUPT Then
             Info = "Device memory is corrupted."
-        ElseIf ErrCode = 12 Then
+        ElseIf ErrCode = FT_INTERNAL_HW_ERROR Then
             Info = "Internal hardware error."
-        ElseIf ErrCode = 13 Then
+        ElseIf ErrCode = FT_INVALID_RESP_SIZE Then
             Info = "Invalid response received from the device."
-        ElseIf ErrCode = 14 Then
+        ElseIf ErrCode = FT_PIN_EXPIRED Then
             Info = "PIN retry attempts has expired."
-        ElseIf ErrCode = 15 Then
+        ElseIf ErrCode = FT_ALREADY_EXISTS Then
             Info = "Directory or file already exist."
-        ElseIf ErrCode = 16 Then
+        ElseIf ErrCode = FT_NOT_ENOUGH_MEMORY Then
             Info = "Not enough memory to perform the operation."
-        ElseIf ErrCode = 17 Then
+        ElseIf ErrCode = FT_INVALID_PARAMETER Then
             Info = "Invalid parameter sent to API."
-        ElseIf ErrCode = 19 Then
+        ElseIf ErrCode = FT_INPUT_TOO_LONG Then
             Info = "Input data is too long."
-        ElseIf ErrCode = 20 Then
+        ElseIf ErrCode = FT_INVALID_FILE_SELECTED Then
             Info = "Invalid file selected or operation."
-        ElseIf ErrCode = 21 Then
+        ElseIf ErrCode = FT_DEVICE_IN_USE Then
             Info = "The device is currently in use."
-        ElseIf ErrCode = 22 Then
+        ElseIf ErrCode = FT_INVALID_API_VERSION Then
             Info = "The version of this library is not supported."
-        ElseIf ErrCode = 23 Then
+        ElseIf ErrCode = FT_TIME_OUT_ERROR Then
             Info = "Communication time-out."
-        ElseIf ErrCode = 24 Then
+        ElseIf ErrCode = FT_ITEM_NOT_FOUND Then
             Info = "Item not found."
-        ElseIf ErrCode = 25 Then
+        ElseIf ErrCode = FT_COMMAND_ABORTED Then
             Info = "Communication error, command aborted."
-        ElseIf ErrCode = &HFF Then
+        ElseIf ErrCode = FT_INVALID_STATUS Then
             Info = "Invalid status."
         Else
             Info = "An unknown error occurred."
@@ -220,13 +220,13 @@ Partial Friend Class frmMain
     '*** Acccess Right code change to string
     '********************************
     Private Function AccessToString(ByRef AccessCode As Byte)
-        If AccessCode = &H0 Then
+        If AccessCode = EPAS_ACCESS_ANYONE Then
             AccessToString = "ALWAYS"
-        ElseIf AccessCode = &H1 Then
+        ElseIf AccessCode = EPAS_ACCESS_USER Then
             AccessToString = "PIN"
-        ElseIf AccessCode = &H2 Then
+        ElseIf AccessCode = EPAS_ACCESS_OFFICER Then
             AccessToString = "MASTER"
-        ElseIf AccessCode = &H7 Then
+        ElseIf AccessCode = EPAS_ACCESS_NONE Then
             AccessToString = "NONE"
         End If
     End Function
@@ -236,7 +236,7 @@ Partial Friend Class frmMain
     Private Function CapabilitiesToString(ByRef CapCode As Integer)
         Dim TempStr As String = ""
         ' Only bit 0 is decoded; a code without it yields "N/A".
-        If (CapCode And &H1) = &H1 Then
+        If (CapCode And EPAS_CAPS_MD5HMAC) = EPAS_CAPS_MD5HMAC Then
             TempStr = TempStr & "MD5-HMAC "
         End If
 
@@ -258,7 +258,7 @@ Partial Friend Class frmMain
         Dim lTmp As Integer
         Dim tmpStr As String
 
-        epsSerialNumStr = ePass.GetProperty(7, " ", 128)
+        epsSerialNumStr = ePass.GetProperty(EPAS_PROP_SERNUM, " ", 128)
         If False = CheckOP("Get the serial number") Then
             GetDeviceInfo = False
             Exit Function
@@ -267,12 +267,12 @@ Partial Friend Class frmMain
         strDisplay = "Serial Number ........... : 0x" & epsSerialNumStr
         Call ShowResult(strDisplay)
 
-        tmpStr = ePass.GetProperty(11, " ", 128)
+        tmpStr = ePass.GetProperty(EPAS_PROP_FRIENDLY_NAME, " ", 128)
         ' The token name is the one property allowed to fail. Code 24 (item not found) means no
         ' name is set, and it is shown as a success with a placeholder text.
         bRevCode = ConvertErrorCode()
-        If (bRevCode = 0) Or (bRevCode = 24) Then
-            ' Err still holds the code 24 failure; clearing it keeps the next CheckOP from
+        If (bRevCode = 0) Or (bRevCode = FT_ITEM_NOT_FOUND) Then
+            ' Err still holds the FT_ITEM_NOT_FOUND failure; clearing it keeps the next CheckOP from
             ' reporting it against the version query.
             Err.Clear()
             ShowInfo(System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Black), "* Get token name successful.")
@@ -311,7 +311,7 @@ Partial Friend Class frmMain
         strDisplay = strDisplay & Hex(epsVersionInfo.ucProductCode)
         Call ShowResult(strDisplay)
 
-        sTempStr = ePass.GetProperty(1, " ", 128)
+        sTempStr = ePass.GetProperty(EPAS_PROP_MEM_SIZE, " ", 128)
         If False = CheckOP("Get the size of memory") Then
             GetDeviceInfo = False
             Exit Function
@@ -339,7 +339,7 @@ Partial Friend Class frmMain
         Call ShowResult("Create access ........... : " & AccessToString(epsAccessInfo.ucCreateAccess))
         Call ShowResult("Delete access ........... : " & AccessToString(epsAccessInfo.ucDeleteAccess))
 
-        epsCapabilityStr = ePass.GetProperty(0, " ", 128)
+        epsCapabilityStr = ePass.GetProperty(EPAS_PROP_CAPABILITIES, " ", 128)
         If False = CheckOP("Get capabilities") Then
             GetDeviceInfo = False
             Exit Function
@@ -432,12 +432,12 @@ Partial Friend Class frmMain
 		'*** Create and Write to the first key file ***
 		epsFileInfo.lID = &H1234
 		epsFileInfo.lFileSize = 16
-		epsFileInfo.ucFileType = 4
+		epsFileInfo.ucFileType = EPAS_FILETYPE_KEY
 		' Access code 7 reads as NONE in AccessToString, so the key cannot be read back. The token
 		' uses it only through its own MD5HMAC, by file ID.
-		epsFileInfo.ucReadAccess = &H7
-		epsFileInfo.ucWriteAccess = &H0
-		epsFileInfo.ucCryptAccess = &H0
+		epsFileInfo.ucReadAccess = EPAS_ACCESS_NONE
+		epsFileInfo.ucWriteAccess = EPAS_ACCESS_ANYONE
+		epsFileInfo.ucCryptAccess = EPAS_ACCESS_ANYONE
 		'*** Save operation result ***
 
 		ePass.CreateFile(&H0, epsFileInfo)
@@ -459,10 +459,10 @@ Partial Friend Class frmMain
 		epsFileInfo.lID = &H2345
 		epsFileInfo.lFileSize = 16
 		'*** Save operation result ***
-		epsFileInfo.ucFileType = 4
-		epsFileInfo.ucReadAccess = &H7
-		epsFileInfo.ucWriteAccess = &H0
-		epsFileInfo.ucCryptAccess = &H0
+		epsFileInfo.ucFileType = EPAS_FILETYPE_KEY
+		epsFileInfo.ucReadAccess = EPAS_ACCESS_NONE
+		epsFileInfo.ucWriteAccess = EPAS_ACCESS_ANYONE
+		epsFileInfo.ucCryptAccess = EPAS_ACCESS_ANYONE
 		ePass.CreateFile(&H0, epsFileInfo)
 		If False = CheckOP("Create second key file") Then
 			RemoveDemoDir(&H200)
@@ -537,7 +537,7 @@ Partial Friend Class frmMain
         Call ShowInfo(System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Magenta), "Domonstraction for device management function")
         Call ShowInfo(System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Magenta), "=============================================")
 
-        ePass.OpenDevice(1, VariantType.Empty)
+        ePass.OpenDevice(EPAS_OPEN_FIRST, VariantType.Empty)
         ' Only after this succeeds are the file and crypto buttons enabled. They stay enabled even
         ' if reading the device details fails afterwards.
         If False = CheckOP("Open first device") Then
@@ -575,10 +575,10 @@ Partial Friend Class frmMain
         epsFileInfo.lID = &H32F5
         epsFileInfo.lFileSize = 32
         epsFileInfo.lFlags = &H0
-        epsFileInfo.ucFileType = 2
-        epsFileInfo.ucReadAccess = &H0
-        epsFileInfo.ucWriteAccess = &H0
-        epsFileInfo.ucCryptAccess = &H0
+        epsFileInfo.ucFileType = EPAS_FILETYPE_DATA
+        epsFileInfo.ucReadAccess = EPAS_ACCESS_ANYONE
+        epsFileInfo.ucWriteAccess = EPAS_ACCESS_ANYONE
+        epsFileInfo.ucCryptAccess = EPAS_ACCESS_ANYONE
 
         ePass.CreateFile(&H0, epsFileInfo)
         If False = CheckOP("Create a file for demo") Then
@@ -681,7 +681,7 @@ Partial Friend Class frmMain
         Call ShowResult("Driver version : " & strTmp)
 
         ' create the context
-        ePass.CreateContext(&H0, &H200)
+        ePass.CreateContext(&H0, EPAS_API_VERSION)
         ' The context is made once at load, before any device is opened, and on close it is
         ' deleted only after CloseDevice.
         Call CheckOP("Create ePass device context handle")
