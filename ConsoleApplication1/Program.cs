@@ -16,7 +16,6 @@ namespace ConsoleApplication1
 
             string s32 = "";
             byte[] ByteRes = new byte[128];
-            byte[] ByteResByte = new byte[128];
             byte[] ByteSource = new byte[16];
             string szStr = "";
             string szStr1 = "";
@@ -39,18 +38,18 @@ namespace ConsoleApplication1
                 //get property
                 System.Console.WriteLine("GetProperty...");
                 s32 = token.GetProperty(0, "", 4);
-                szStr = "    Capability   : " + s32 + "";
+                szStr = "    Capability   : " + s32;
                 System.Console.WriteLine(szStr);
                 s32 = token.GetProperty(1, "", 4);
-                szStr = "    Memory Size   : " + s32 + "";
+                szStr = "    Memory Size   : " + s32;
                 System.Console.WriteLine(szStr);
                 s32 = token.GetProperty(11, "", 32);
-                szStr = "    Friendly Name   : " + s32 + "";
+                szStr = "    Friendly Name   : " + s32;
                 System.Console.WriteLine(szStr);
                 s32 = token.GetProperty(7, "", 8);
                 szStr = "    Serial Number : ";
-                szStr = szStr + s32 + "";
-                System.Console.WriteLine(szStr + "");
+                szStr = szStr + s32;
+                System.Console.WriteLine(szStr);
 
 
                 //get version and system info
@@ -77,19 +76,18 @@ namespace ConsoleApplication1
                 System.Console.WriteLine("ChangeDir To Root Dir succeed. ");
 
                 //current path
-                var path1 = token.GetCurrentDir(0, 8, out count);
                 // GetCurrentDir returns an object, so a cast to int[] is needed; it throws
                 // InvalidCastException, not COMException, if the returned type differs.
-                path = (int[])path1;
+                path = (int[])token.GetCurrentDir(0, 8, out count);
                 System.Console.WriteLine("GetCurrentPath succeed. ");
                 szStr = "    Current Path : ";
                 // count from GetCurrentDir bounds the loop; path is replaced by the returned
                 // array, so its original 8 slots are not what is indexed.
                 for (i = 0; i < count; i++)
                 {
-                    szStr = szStr + "\\" + path[i].ToString() + "";
+                    szStr = szStr + "\\" + path[i].ToString();
                 }
-                System.Console.WriteLine(szStr + "");
+                System.Console.WriteLine(szStr);
 
                 //create file
                 info.lID = 0x01;
@@ -138,13 +136,12 @@ namespace ConsoleApplication1
 
                 // ByteRes is reused later: Read and GenRandom replace it with the array they
                 // return, so its 128-byte size only matters for this first write of 4 bytes.
-                ByteRes[0x00] = ByteRes[0x01] = ByteRes[0x02] = ByteRes[0x03] = (byte)(56);
+                ByteRes[0x00] = ByteRes[0x01] = ByteRes[0x02] = ByteRes[0x03] = 56;
                 token.Write(0, 0, ByteRes, 4, out bytes);
                 szStr = "Write succeed. " + bytes.ToString() + " bytes written.<br>";
                 System.Console.WriteLine(szStr);
 
-                object ret = token.Read(0, 0, 0x04, out bytes);
-                ByteRes = (byte[])ret;
+                ByteRes = (byte[])token.Read(0, 0, 0x04, out bytes);
                 System.Console.WriteLine("Read succeed. ");
                 szStr = "    File Content : ";
                 // Loop to the count Read reports, not the buffer length, so a short read prints
@@ -160,9 +157,8 @@ namespace ConsoleApplication1
                     k = k & 0xF;
                     // Convert.ToString(n, 16) on one nibble yields one digit with no padding;
                     // splitting the nibbles keeps a leading zero, so 5 prints as "05".
-                    szStr = szStr + Convert.ToString(k, 16) + Convert.ToString(j, 16) + "";
+                    szStr = szStr + Convert.ToString(k, 16) + Convert.ToString(j, 16);
                 }
-                szStr = szStr + "";
                 System.Console.WriteLine(szStr);
 
                 token.CloseFile();
@@ -171,7 +167,7 @@ namespace ConsoleApplication1
 
                 token.OpenFile(0x30, 0x02, ref info);
                 System.Console.WriteLine("OpenFile 2 succeed.");
-                szStr = "     Granted Access Right : 0x" + Convert.ToString(info.ucGrantedAccess, 16) + "";
+                szStr = "     Granted Access Right : 0x" + Convert.ToString(info.ucGrantedAccess, 16);
                 System.Console.WriteLine(szStr);
                 szStr1 = "Test data to be written to the file.";
                 // The length passed is the string's character count; the bytes-written figure
@@ -182,8 +178,7 @@ namespace ConsoleApplication1
 
                 // Reads back as many bytes as were requested for writing, so the read stays inside
                 // the 64-byte size given to file 2 only while szStr1 is no longer than 64.
-                ret = token.Read(0, 0, szStr1.Length, out bytes);
-                ByteRes = (byte[]) ret;
+                ByteRes = (byte[])token.Read(0, 0, szStr1.Length, out bytes);
                 szStr = "Read succeed. " + bytes.ToString() + " bytes read.";
                 System.Console.WriteLine(szStr);
 
@@ -193,11 +188,9 @@ namespace ConsoleApplication1
 
                 token.OpenFile(0x20, 0x03, ref info);
                 System.Console.WriteLine("OpenFile 3 succeed.");
-                ByteResByte[0] = 56;
                 // The 16 random bytes fill exactly the 16-byte size given to file 3 when it was
                 // created.
-                ret = token.GenRandom(0, 16);
-                ByteRes = (byte[]) ret;
+                ByteRes = (byte[])token.GenRandom(0, 16);
                 System.Console.WriteLine("GenRandom succeed.");
                 token.Write(0, 0, ByteRes, 16, out bytes);
                 szStr = "Write succeed. " + bytes.ToString() + " bytes written.";

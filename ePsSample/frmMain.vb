@@ -29,7 +29,7 @@ Partial Friend Class frmMain
 		epsDirInfo.lID = DirID
 		' epsDirInfo.lID must be set before this call; the application name and the GUID bytes
 		' filled in frmMain_Load are passed with it.
-		ePass.CreateDir(0, epsStrAppName, CObj(epsGUID), epsDirInfo)
+		ePass.CreateDir(0, epsStrAppName, epsGUID, epsDirInfo)
 		CreateDemoDir = CheckOP("Create a directory for demo")
 	End Function
 	'************************************************
@@ -94,7 +94,6 @@ Partial Friend Class frmMain
 			End If
 			'*** For each byte in this line ***
 			For j = 0 To lLineSize - 1
-				bTempChar = ""
 				bTempChar = Hex((Data(j + i))) & " "
 				' Hex gives a single digit below 16 (10 becomes "A"), so a zero is prefixed to
 				' keep two digits per byte.
@@ -252,7 +251,6 @@ Partial Friend Class frmMain
     Private Function GetDeviceInfo()
         On Error Resume Next
         Dim sTempStr As String
-        Dim bSN(31) As Byte
         Dim strDisplay As String
         Dim bRevCode As Integer
         Dim lTmp As Integer
@@ -263,7 +261,6 @@ Partial Friend Class frmMain
             GetDeviceInfo = False
             Exit Function
         End If
-        strDisplay = ""
         strDisplay = "Serial Number ........... : 0x" & epsSerialNumStr
         Call ShowResult(strDisplay)
 
@@ -300,7 +297,6 @@ Partial Friend Class frmMain
         VersionToString(lTmp, strDisplay)
         Call ShowResult("Driver API version ...... : " & strDisplay)
 
-        strDisplay = ""
         ' Str puts a leading space before a positive number (Str(3) is " 3"), so Trim is needed to
         ' join the parts as "3.1".
         strDisplay = Trim(Str(epsVersionInfo.ucFwVerMajor)) & "." & Trim(Str(epsVersionInfo.ucFwVerMinor))
@@ -449,7 +445,7 @@ Partial Friend Class frmMain
 		End If
 
 		'*** Save the first key ***
-		ePass.Write(&H0, &H0, CObj(FirstKeyFile), 16, dwWriteReadLen)
+		ePass.Write(&H0, &H0, FirstKeyFile, 16, dwWriteReadLen)
 		If False = CheckOP("Save to first key file") Then
 			RemoveDemoDir(&H200)
 			Exit Sub
@@ -470,7 +466,7 @@ Partial Friend Class frmMain
 		End If
 
 		'*** Save the second key ***
-		ePass.Write(&H0, &H0, CObj(SecondKeyFile), 16, dwWriteReadLen)
+		ePass.Write(&H0, &H0, SecondKeyFile, 16, dwWriteReadLen)
 		If False = CheckOP("Save to second key file") Then
 			RemoveDemoDir(&H200)
 			Exit Sub
@@ -589,7 +585,7 @@ Partial Friend Class frmMain
         strDemoData = "This is a demo for VB."
         StringToByteArray(bDemoData, strDemoData, Len(strDemoData))
         ' Only the 22 characters of the text are written, though bDemoData holds 32 bytes.
-        ePass.Write(0, 0, CObj(bDemoData), Len(strDemoData), dwWriteReadLen)
+        ePass.Write(0, 0, bDemoData, Len(strDemoData), dwWriteReadLen)
         If False = CheckOP("Write something to the demo-file") Then
             RemoveDemoDir(&H400)
             Exit Sub
@@ -609,7 +605,7 @@ Partial Friend Class frmMain
             Exit Sub
         End If
         ' Read data from file
-        bDemoData = CType(ePass.Read(0, 0, CInt(epsFileInfo.lFileSize), dwReadBytes), Byte())
+        bDemoData = CType(ePass.Read(0, 0, epsFileInfo.lFileSize, dwReadBytes), Byte())
         If False = CheckOP("Read from the demo-file") Then
             RemoveDemoDir(&H400)
             Exit Sub
