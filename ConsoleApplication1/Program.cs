@@ -14,7 +14,7 @@ namespace ConsoleApplication1
             WVersionInfo vinfo = default(WVersionInfo);
             WSysInfo sysinfo = default(WSysInfo);
 
-            string s32 = "";
+            string szProperty = "";
             byte[] ByteRes = new byte[128];
             byte[] ByteSource = new byte[16];
             string szStr = "";
@@ -37,18 +37,18 @@ namespace ConsoleApplication1
                 szStr = "";
                 //get property
                 System.Console.WriteLine("GetProperty...");
-                s32 = token.GetProperty(0, "", 4);
-                szStr = "    Capability   : " + s32;
+                szProperty = token.GetProperty(0, "", 4);
+                szStr = "    Capability   : " + szProperty;
                 System.Console.WriteLine(szStr);
-                s32 = token.GetProperty(1, "", 4);
-                szStr = "    Memory Size   : " + s32;
+                szProperty = token.GetProperty(1, "", 4);
+                szStr = "    Memory Size   : " + szProperty;
                 System.Console.WriteLine(szStr);
-                s32 = token.GetProperty(11, "", 32);
-                szStr = "    Friendly Name   : " + s32;
+                szProperty = token.GetProperty(11, "", 32);
+                szStr = "    Friendly Name   : " + szProperty;
                 System.Console.WriteLine(szStr);
-                s32 = token.GetProperty(7, "", 8);
+                szProperty = token.GetProperty(7, "", 8);
                 szStr = "    Serial Number : ";
-                szStr = szStr + s32;
+                szStr = szStr + szProperty;
                 System.Console.WriteLine(szStr);
 
 

@@ -138,16 +138,16 @@ Partial Friend Class frmMain
 		ShowInfo(System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Red), aTempStr)
 	End Sub
 	Private Function ConvertErrorCode()
-		Dim i As Byte, j As String, sTmp As String
+		Dim bCode As Byte, sHex As String, sTmp As String
 
 		' Only the low byte of the error number is kept. For example, Err.Number &H80040018 gives
 		' Hex "80040018", Right 2 gives "18", and the result is 24. No error gives "0", so the
 		' result is 0.
-		j = Hex(Err.Number)
-		sTmp = Strings.Right(j, 2)
-		i = Val("&H" & sTmp)
+		sHex = Hex(Err.Number)
+		sTmp = Strings.Right(sHex, 2)
+		bCode = Val("&H" & sTmp)
 		
-		ConvertErrorCode = i
+		ConvertErrorCode = bCode
 	End Function
     '********************************
     '*** Show error and exit
